@@ -104,7 +104,7 @@ Public Class Form1
             Exit Sub
         End If
 
-        fn = fn & "\" & Format(Now(), "yyyyMMddHHmmss") & ".jpg"
+        fn = IO.Path.Combine(fn, Format(Now(), "yyyyMMddHHmmss") & ".jpg")
 
         For rw As Integer = 0 To DGV1.Rows.Count - 1
             fn2 = DGV1("filename", rw).Value
@@ -164,7 +164,11 @@ Public Class Form1
                   "確定產出嗎？", vbQuestion + vbYesNo) = vbYes Then
 
             newmmap.Save(fn, Imaging.ImageFormat.Jpeg)
-            Diagnostics.Process.Start(fn)
+            Try
+                Diagnostics.Process.Start(fn)
+            Catch ex As Exception
+
+            End Try
         End If
 
         ' Without a licence file, one trial use is spent whether or not the user chose to save.
