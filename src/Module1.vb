@@ -115,7 +115,7 @@ Module Module1
                 AppDoEvents(2)
                 If InStr(LCase(ex.Message), "is already an open datareader associated with this connection") > 0 Or InStr(LCase(ex.Message), "connection property has not been set or is null") > 0 Then
                     Dim cnFbi As New MySql.Data.MySqlClient.MySqlConnection
-                    cnFbi.ConnectionString = "Server=" & "mysql-server.example" & " ;" & "User=" & DecodeW("<ENCODED_DB_USER>") & "; Password=" & DecodeW("<ENCODED_DB_PASSWORD>") & ";" & "Database=" & "lcdata" & "; Pooling=false;" & "CharSet=utf8"
+                    cnFbi.ConnectionString = "Server=" & My.Settings.dbserver & " ;" & "User=" & DecodeW("<ENCODED_DB_USER>") & "; Password=" & DecodeW("<ENCODED_DB_PASSWORD>") & ";" & "Database=" & "lcdata" & "; Pooling=false;" & "CharSet=utf8"
                     cnFbi.Open()
                     Dim dataTable2 As New DataTable
                     Dim dataAdapter2 As MySql.Data.MySqlClient.MySqlDataAdapter = New MySql.Data.MySqlClient.MySqlDataAdapter(sqlStr, cnFbi)
@@ -142,7 +142,7 @@ Module Module1
     Public Function SqlqueryAmazonInsertUpdate(ByVal str As String) As Integer
         SqlqueryAmazonInsertUpdate = 0
         If cnAmazon.ConnectionString = "" Then
-            cnAmazon.ConnectionString = "Server=" & "mysql-server.example" & " ;" & "User=" & DecodeW("<ENCODED_DB_USER>") & "; Password=" & DecodeW("<ENCODED_DB_PASSWORD>") & " ; Database=" & "lcdata" & "; Pooling=false;" & "CharSet=utf8mb4"
+            cnAmazon.ConnectionString = "Server=" & My.Settings.dbserver & " ;" & "User=" & DecodeW("<ENCODED_DB_USER>") & "; Password=" & DecodeW("<ENCODED_DB_PASSWORD>") & " ; Database=" & "lcdata" & "; Pooling=false;" & "CharSet=utf8mb4"
             cnAmazon.Open()
         End If
 

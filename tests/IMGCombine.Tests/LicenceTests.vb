@@ -1,0 +1,41 @@
+' Jobs 8 and 9: the licence file at start, and the activation dialog against the licence database.
+Public Class LicenceTests
+    Private ReadOnly licenceFile As String = Path.Combine(Folder, "img_combine.lc")
+
+    Public Sub New()
+        FreshInstall()
+    End Sub
+
+    <Fact>
+    Public Sub LicenceFileThatDoesNotMatchLeavesMergeDisabled()
+        File.WriteAllText(licenceFile, "00-11-22")
+        Using dialogs As New Dialogs()
+            Dim form = Start()
+            Assert.Empty(dialogs.Messages)
+            Assert.False(form.ToolStripButton3.Enabled)
+            form.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ActivationRefusesUnknownAndEmptyCodes()
+        ' The dialog is modal: the codes are typed and 啟用 clicked once its own message loop runs.
+        Dim activate As Action(Of Form) =
+            Sub(dialog) dialog.BeginInvoke(Sub()
+                                               Dim act = CType(dialog, IMG_Combine.FormAct)
+                                               act.TextBox1.Text = "no-such-code"
+                                               act.Button1.PerformClick()
+                                               act.TextBox1.Text = ""
+                                               act.Button1.PerformClick()
+                                               act.Close()
+                                           End Sub)
+        Using dialogs As New Dialogs(activate)
+            Dim form = Start()
+            GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                Invoke(form.LinkLabel1, {New LinkLabelLinkClickedEventArgs(form.LinkLabel1.Links(0))})
+            Assert.Equal({"還可試用 10 次", "序號錯誤", "序號錯誤"}, dialogs.Messages)
+            Assert.False(File.Exists(licenceFile))
+            form.Close()
+        End Using
+    End Sub
+End Class
