@@ -12,8 +12,12 @@ Public Module Program
         File.Delete(Path.Combine(Folder, "img_combine.lc"))
     End Sub
 
+    ' The main form that the program's application object creates, shown.
     Public Function Start() As IMG_Combine.Form1
-        Dim form As New IMG_Combine.Form1
+        Dim app As New IMG_Combine.My.MyApplication
+        Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        GetType(IMG_Combine.My.MyApplication).GetMethod("OnCreateMainForm", flags).Invoke(app, Nothing)
+        Dim form = CType(GetType(ApplicationServices.WindowsFormsApplicationBase).GetProperty("MainForm", flags).GetValue(app), IMG_Combine.Form1)
         form.Show()
         Return form
     End Function
