@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ' Answers the program's modal message boxes and dialogs the way a user would, and keeps what the
 ' message boxes said. The answers are used in order: "Yes" or "No" for a Yes/No message box (boxes
 ' with OK alone need none), the file names to pick in a file dialog (Nothing cancels it), a

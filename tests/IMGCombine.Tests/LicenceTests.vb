@@ -31,7 +31,7 @@ Public Class LicenceTests
                                            End Sub)
         Using dialogs As New Dialogs(activate)
             Dim form = Start()
-            GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+            GetType(LinkLabel).GetMethod("OnLinkClicked", Hidden).
                 Invoke(form.LinkLabel1, {New LinkLabelLinkClickedEventArgs(form.LinkLabel1.Links(0))})
             Assert.Equal({"還可試用 10 次", "序號錯誤", "序號錯誤"}, dialogs.Messages)
             Assert.False(File.Exists(licenceFile))

@@ -4,6 +4,7 @@
 Public Module Program
 
     Public ReadOnly Folder As String = My.Application.Info.DirectoryPath
+    Public Const Hidden = BindingFlags.Instance Or BindingFlags.NonPublic
 
     ' A fresh install: default settings, no counter file, no licence file.
     Public Sub FreshInstall()
@@ -15,9 +16,8 @@ Public Module Program
     ' The main form that the program's application object creates, shown.
     Public Function Start() As IMG_Combine.Form1
         Dim app As New IMG_Combine.My.MyApplication
-        Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
-        GetType(IMG_Combine.My.MyApplication).GetMethod("OnCreateMainForm", flags).Invoke(app, Nothing)
-        Dim form = CType(GetType(ApplicationServices.WindowsFormsApplicationBase).GetProperty("MainForm", flags).GetValue(app), IMG_Combine.Form1)
+        GetType(IMG_Combine.My.MyApplication).GetMethod("OnCreateMainForm", Hidden).Invoke(app, Nothing)
+        Dim form = CType(GetType(ApplicationServices.WindowsFormsApplicationBase).GetProperty("MainForm", Hidden).GetValue(app), IMG_Combine.Form1)
         form.Show()
         Return form
     End Function
@@ -26,7 +26,7 @@ Public Module Program
     Public Sub Click(item As ToolStripItem)
         Dim mouse As New MouseEventArgs(MouseButtons.Left, 1, item.Bounds.X + item.Bounds.Width \ 2, item.Bounds.Y + item.Bounds.Height \ 2, 0)
         For Each name In {"OnMouseMove", "OnMouseDown", "OnMouseUp"}
-            GetType(ToolStrip).GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(item.Owner, {mouse})
+            GetType(ToolStrip).GetMethod(name, Hidden).Invoke(item.Owner, {mouse})
         Next
     End Sub
 
