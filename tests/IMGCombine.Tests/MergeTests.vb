@@ -7,7 +7,6 @@ Public Class MergeTests
         FreshInstall()
     End Sub
 
-
     Private Function TwoImages() As String()
         Return {Jpeg(images, "a.jpg", 200, 400, Color.Red), Jpeg(images, "b.jpg", 300, 300, Color.Blue)}
     End Function
