@@ -8,6 +8,8 @@ Public Module Program
 
     ' A fresh install: default settings, no counter file, no licence file.
     Public Sub FreshInstall()
+        ' Mono resets only settings already read from the user's file, so read them first.
+        Dim unused = IMG_Combine.My.MySettings.Default.leftnum
         IMG_Combine.My.MySettings.Default.Reset()
         File.Delete(Path.Combine(Folder, "ic.lic"))
         File.Delete(Path.Combine(Folder, "img_combine.lc"))
