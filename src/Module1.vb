@@ -130,6 +130,7 @@ Module Module1
                     dataAdapter2 = Nothing
                     cnFbi.Close()
                     cnFbi = Nothing
+                    Exit Do
                 Else
                     MsgBox(ex.Message)
                     Exit Do
