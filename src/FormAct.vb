@@ -11,6 +11,7 @@ Public Class FormAct
         str = UCase(str)
         str = MySql.Data.MySqlClient.MySqlHelper.EscapeString(str)
         Dim workRow = SqlQueryAmazon("select * from imgcombine_active where code='" & str & "' and activedat=''")
+        If workRow Is Nothing Then Exit Sub
         If workRow.Rows.Count > 0 Then
             SqlqueryAmazonInsertUpdate("update imgcombine_active set computername='" & MySql.Data.MySqlClient.MySqlHelper.EscapeString(My.Computer.Name) & "',activedat='" & SysDat() & "',activetim='" & SysTim(6) & "' where code='" & str & "'")
             Dim mac = GetMotherBoardCode() & GetCpuNo2() & GetHardDiskSerialNumber(0)

@@ -20,6 +20,7 @@ Public Class LicenceTests
     <Fact>
     Public Sub ActivationRefusesUnknownAndEmptyCodes()
         ' The dialog is modal: the codes are typed and 啟用 clicked once its own message loop runs.
+        Dim failure As Exception = Nothing
         Dim activate As Action(Of Form) =
             Sub(dialog) dialog.BeginInvoke(Sub()
                                                Dim act = CType(dialog, IMG_Combine.FormAct)
@@ -27,13 +28,23 @@ Public Class LicenceTests
                                                act.Button1.PerformClick()
                                                act.TextBox1.Text = ""
                                                act.Button1.PerformClick()
+                                               ' The server drops the idle connection: its error is shown, and the dialog stays.
+                                               IMG_Combine.Module1.SqlqueryAmazonInsertUpdate("set session wait_timeout = 1")
+                                               Threading.Thread.Sleep(2500)
+                                               Try
+                                                   act.Button1.PerformClick()
+                                               Catch ex As Exception
+                                                   failure = ex
+                                               End Try
                                                act.Close()
                                            End Sub)
         Using dialogs As New Dialogs(activate)
             Dim form = Start()
             GetType(LinkLabel).GetMethod("OnLinkClicked", Hidden).
                 Invoke(form.LinkLabel1, {New LinkLabelLinkClickedEventArgs(form.LinkLabel1.Links(0))})
-            Assert.Equal({"還可試用 10 次", "序號錯誤", "序號錯誤"}, dialogs.Messages)
+            Assert.Equal({"還可試用 10 次", "序號錯誤", "序號錯誤"}, dialogs.Messages.Take(3))
+            Assert.Equal(4, dialogs.Messages.Count)
+            Assert.Null(failure)
             Assert.False(File.Exists(licenceFile))
             form.Close()
         End Using
