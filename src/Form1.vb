@@ -120,7 +120,7 @@ Public Class Form1
         ' The canvas is as wide as the widest image. Narrower images are drawn at x = 0.
         Dim newmmap As New Bitmap(maxwidth, lastheight)
         Dim g As Graphics = Graphics.FromImage(newmmap)
-        g.DrawRectangle(Pens.White, 0, 0, maxwidth - 1, lastheight - 1)
+        g.FillRectangle(Brushes.White, 0, 0, maxwidth, lastheight)
 
         lastheight = 0
         ' Rows are drawn in grid order, so the list order is the top-to-bottom order. The 100-px

@@ -28,6 +28,7 @@ Public Class MergeTests
             Using bmp As New Bitmap(merged)
                 Assert.Equal(New Size(300, 900), bmp.Size)
                 AssertColor(Color.Red, bmp.GetPixel(5, 5))
+                AssertColor(Color.White, bmp.GetPixel(250, 200))
                 AssertColor(Color.White, bmp.GetPixel(5, 450))
                 AssertColor(Color.Blue, bmp.GetPixel(295, 550))
                 AssertColor(Color.White, bmp.GetPixel(295, 850))
