@@ -78,6 +78,9 @@ Public Class Form1
         End Select
     End Sub
     Private Sub DataAllDel()
+        For Each r As DataGridViewRow In DGV1.Rows
+            r.Cells("bimg").Value.Dispose()
+        Next
         SetDGV1()
     End Sub
     Private Sub RunComBine()
@@ -115,6 +118,7 @@ Public Class Form1
             ' Each image reserves its height plus a 100-px gap, including after the last one. For
             ' heights 400 and 300 the canvas is 400+100+300+100 = 900 tall.
             lastheight = lastheight + im1.Height + 100
+            im1.Dispose()
         Next
 
         ' The canvas is as wide as the widest image. Narrower images are drawn at x = 0.
@@ -133,7 +137,9 @@ Public Class Form1
             lastheight = lastheight + im1.Height
             g.DrawImage(My.Resources.white, 0, lastheight)
             lastheight = lastheight + 100
+            im1.Dispose()
         Next
+        g.Dispose()
 
         'save image to temp file 
         Dim tmpFN As String = My.Computer.FileSystem.GetTempFileName
@@ -170,6 +176,7 @@ Public Class Form1
 
             End Try
         End If
+        newmmap.Dispose()
 
         ' Without a licence file, one trial use is spent whether or not the user chose to save.
         ' CheckCOPY then disables merging once the count reaches zero.
@@ -212,7 +219,9 @@ Public Class Form1
     Private Sub DataDel()
         If DGV1.Rows.Count <= 0 Then Exit Sub
 
+        Dim img As Image = DGV1("bimg", DGV1.CurrentRow.Index).Value
         DGV1.Rows.RemoveAt(DGV1.CurrentRow.Index)
+        img.Dispose()
     End Sub
     Private Sub DataOpenImg()
         Dim OpenFile As New OpenFileDialog
