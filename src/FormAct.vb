@@ -1,6 +1,10 @@
 Public Class FormAct
     Private Sub FormAct_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        SqlqueryAmazonInsertUpdate("")
+        Try
+            SqlqueryAmazonInsertUpdate("")
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
     End Sub
     Private Sub FormAct_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         MyBase.Dispose()

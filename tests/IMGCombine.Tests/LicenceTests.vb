@@ -49,4 +49,29 @@ Public Class LicenceTests
             form.Close()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ActivationDialogOpensWhenTheServerDoesNotAnswer()
+        ' A program just started, whose licence server refuses the connection.
+        Dim server = IMG_Combine.My.MySettings.Default.dbserver
+        IMG_Combine.Module1.cnAmazon = New MySql.Data.MySqlClient.MySqlConnection
+        IMG_Combine.My.MySettings.Default("dbserver") = "127.0.0.2"
+        Dim opened As Boolean
+        ' The dialog's connection error is shown while it loads; it is closed once it is shown.
+        Using dialogs As New Dialogs(New Action(Of Form)(Sub(dialog) AddHandler dialog.Shown, Sub()
+                                                                                              opened = True
+                                                                                              dialog.BeginInvoke(Sub() dialog.Close())
+                                                                                          End Sub))
+            Dim form = Start()
+            Try
+                GetType(LinkLabel).GetMethod("OnLinkClicked", Hidden).
+                    Invoke(form.LinkLabel1, {New LinkLabelLinkClickedEventArgs(form.LinkLabel1.Links(0))})
+            Finally
+                IMG_Combine.My.MySettings.Default("dbserver") = server
+                form.Close()
+            End Try
+            Assert.True(opened)
+            Assert.Equal(2, dialogs.Messages.Count)
+        End Using
+    End Sub
 End Class
