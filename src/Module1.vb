@@ -142,7 +142,7 @@ Module Module1
 
     Public Function SqlqueryAmazonInsertUpdate(ByVal str As String) As Integer
         SqlqueryAmazonInsertUpdate = 0
-        If cnAmazon.ConnectionString = "" Then
+        If cnAmazon.State <> ConnectionState.Open Then
             cnAmazon.ConnectionString = "Server=" & My.Settings.dbserver & " ;" & "User=" & DecodeW("<ENCODED_DB_USER>") & "; Password=" & DecodeW("<ENCODED_DB_PASSWORD>") & " ; Database=" & "lcdata" & "; Pooling=false;" & "CharSet=utf8mb4"
             cnAmazon.Open()
         End If
