@@ -122,8 +122,8 @@ Public Class Form1
         Next
 
         ' The canvas is as wide as the widest image. Narrower images are drawn at x = 0.
-        Dim newmmap As New Bitmap(maxwidth, lastheight)
-        Dim g As Graphics = Graphics.FromImage(newmmap)
+        Dim newBitmap As New Bitmap(maxwidth, lastheight)
+        Dim g As Graphics = Graphics.FromImage(newBitmap)
         g.FillRectangle(Brushes.White, 0, 0, maxwidth, lastheight)
 
         lastheight = 0
@@ -151,7 +151,7 @@ Public Class Form1
         End Try
 
         tmpFN = tmpFN & ".jpg"
-        newmmap.Save(tmpFN, Imaging.ImageFormat.Jpeg)
+        newBitmap.Save(tmpFN, Imaging.ImageFormat.Jpeg)
         Dim tsize As Long = My.Computer.FileSystem.GetFileInfo(tmpFN).Length
         If tsize <> 0 Then
             ' CInt rounds half to even: 1536 bytes gives 2 k, and 2560 bytes also gives 2 k.
@@ -169,14 +169,14 @@ Public Class Form1
                   "檔案大小：" & tsize & " k" & vbCrLf & vbCrLf &
                   "確定產出嗎？", vbQuestion + vbYesNo) = vbYes Then
 
-            newmmap.Save(fn, Imaging.ImageFormat.Jpeg)
+            newBitmap.Save(fn, Imaging.ImageFormat.Jpeg)
             Try
                 Diagnostics.Process.Start(fn)
             Catch ex As Exception
 
             End Try
         End If
-        newmmap.Dispose()
+        newBitmap.Dispose()
 
         ' Without a licence file, one trial use is spent whether or not the user chose to save.
         ' CheckCOPY then disables merging once the count reaches zero.
@@ -226,8 +226,7 @@ Public Class Form1
     Private Sub DataOpenImg()
         Dim OpenFile As New OpenFileDialog
         Dim fn As String
-        Dim iscadd As Boolean
-        Dim newiamge As Image
+        Dim isListed As Boolean
         Dim newicell As DataGridViewImageCell
         Dim newsize As Long
 
@@ -238,17 +237,17 @@ Public Class Form1
 
             If (.FileNames.Count > 0) Then
                 For i As Integer = 0 To .FileNames.Count - 1
-                    iscadd = False
+                    isListed = False
                     fn = .FileNames(i)
                     For c As Integer = 0 To DGV1.Rows.Count - 1
                         ' Paths are compared as exact strings, so an already listed file is
                         ' skipped.
                         If DGV1("filename", c).Value = fn Then
-                            iscadd = True
+                            isListed = True
                             Exit For
                         End If
                     Next
-                    If iscadd = False Then
+                    If isListed = False Then
                         DGV1.Rows.Add()
                         DGV1("filename", DGV1.Rows.Count - 1).Value = fn
 
@@ -256,8 +255,7 @@ Public Class Form1
                         newicell.ImageLayout = DataGridViewImageCellLayout.Zoom
                         ' Image.FromFile keeps the source file locked while the thumbnail stays in
                         ' the grid.
-                        newiamge = Image.FromFile(fn)
-                        newicell.Value = newiamge
+                        newicell.Value = Image.FromFile(fn)
 
                         newsize = My.Computer.FileSystem.GetFileInfo(fn).Length
                         If newsize <> 0 Then
