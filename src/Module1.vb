@@ -68,8 +68,6 @@ Module Module1
             For counter As Integer = 0 To Net.Dns.GetHostAddresses(HostNameOrIP).Count - 1
                 Dim destIP As Net.IPAddress = Net.Dns.GetHostAddresses(HostNameOrIP)(counter)
                 Dim MacArr(5) As Byte
-                Dim ipbytes() As Byte = destIP.GetAddressBytes()
-                Dim Myip As Integer = BitConverter.ToInt32(ipbytes, 0)
                 Dim lenMac As Integer = MacArr.Length
                 SendARP(BitConverter.ToInt32(destIP.GetAddressBytes(), 0), 0, MacArr, lenMac)
                 Dim mac_dest As String = BitConverter.ToString(MacArr, 0, MacArr.Length)
