@@ -6,6 +6,12 @@ Public Class LicenceTests
         FreshInstall()
     End Sub
 
+    ' Clicks the 授權 link, which opens the activation dialog.
+    Private Shared Sub ClickActivationLink(form As IMG_Combine.Form1)
+        GetType(LinkLabel).GetMethod("OnLinkClicked", Hidden).
+            Invoke(form.LinkLabel1, {New LinkLabelLinkClickedEventArgs(form.LinkLabel1.Links(0))})
+    End Sub
+
     <Fact>
     Public Sub LicenceFileThatDoesNotMatchLeavesMergeDisabled()
         File.WriteAllText(licenceFile, "00-11-22")
@@ -40,8 +46,7 @@ Public Class LicenceTests
                                            End Sub)
         Using dialogs As New Dialogs(activate)
             Dim form = Start()
-            GetType(LinkLabel).GetMethod("OnLinkClicked", Hidden).
-                Invoke(form.LinkLabel1, {New LinkLabelLinkClickedEventArgs(form.LinkLabel1.Links(0))})
+            ClickActivationLink(form)
             Assert.Equal({"還可試用 10 次", "序號錯誤", "序號錯誤"}, dialogs.Messages.Take(3))
             Assert.Equal(4, dialogs.Messages.Count)
             Assert.Null(failure)
@@ -64,8 +69,7 @@ Public Class LicenceTests
                                                                                           End Sub))
             Dim form = Start()
             Try
-                GetType(LinkLabel).GetMethod("OnLinkClicked", Hidden).
-                    Invoke(form.LinkLabel1, {New LinkLabelLinkClickedEventArgs(form.LinkLabel1.Links(0))})
+                ClickActivationLink(form)
             Finally
                 IMG_Combine.My.MySettings.Default("dbserver") = server
                 form.Close()
